@@ -90,7 +90,7 @@ Public Class Form1
         Dim i As UInt16 = 0
 
         DataGridView1.Rows.Clear()
-        Do While i < MirrorWords.Length - 1
+        Do While i < MirrorWords.Length
             DataGridView1.Rows.Add()
 
             With DataGridView1.Rows(i)
