@@ -103,6 +103,17 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Connect_EmptyFileAfterAnother_ShowsNoRows()
+        Dim form = Connected(ThreeRecords)
+        File.WriteAllBytes(mirrorFile, {})
+        answered.Clear() ' Mono shows the same dialog window again
+        form.btnConnect.PerformClick()
+        Assert.Equal({"Open", "Open"}, captions)
+        Assert.Equal(0, form.DataGridView1.Rows.Count)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub Edit_StoresAnAcceptedValue_AndPutsItBackForAnXOver31()
         Dim form = Connected(ThreeRecords)
         Dim x = form.DataGridView1.Rows(2).Cells(2)
