@@ -53,12 +53,11 @@ Public Class Form1
 
     Private Function ParseData(ByRef rawData() As Byte)
         Dim nameEnd As UInt32
-        Dim counter As Integer = 0
         Dim x As UInt32 = 0
 
         ' An empty file is an empty list, so the list read before it does not stay.
         ReDim MirrorWords(-1)
-        For i As Integer = counter To rawData.Length - 1 Step 32
+        For i As Integer = 0 To rawData.Length - 1 Step 32
             nameEnd = 0
             Dim str As String = ""
             ' The name ends at its first zero byte or after 28 characters, since a full 28-byte
