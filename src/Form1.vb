@@ -43,7 +43,7 @@ Public Class Form1
         ' Records are fixed at 32 bytes, so 320 bytes gives 10 entries, while 330 bytes cannot be
         ' a mirror list.
         If BinData.Length Mod 32 <> 0 Then  ' not a mult of 32
-            MessageBox.Show("File error: " & CStr(BinData.Length) & " mod 32 <> 0 == WTF" & vbCrLf & vbCrLf & "Not a mirror file?", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("File error: " & BinData.Length & " mod 32 <> 0 == WTF" & vbCrLf & vbCrLf & "Not a mirror file?", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
 
