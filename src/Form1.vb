@@ -62,7 +62,7 @@ Public Class Form1
             Dim str As String = ""
             ' The name ends at its first zero byte or after 28 characters, since a full 28-byte
             ' name has no terminator.
-            Do While rawData(i + nameEnd) <> 0 ' a 0 byte ends the name
+            Do While rawData(i + nameEnd) <> byte0 ' a 0 byte ends the name
                 str = str & Chr(rawData(i + nameEnd))
                 nameEnd = nameEnd + 1
                 If nameEnd > 27 Then Exit Do
@@ -225,7 +225,7 @@ Public Class Form1
         Dim binData(27) As Byte
         Dim i As UInt32 = 0
         Do While i < binData.Length
-            binData(i) = 0
+            binData(i) = byte0
             i += 1
         Loop
 
